@@ -23,7 +23,7 @@ Module modMain
         Dim cDestFolder As String = Directory.GetCurrentDirectory
         ' All paths are relative to the current directory, so the launcher must be started from
         ' the install folder.
-        Dim cZipName As String = cDestFolder & "\_ProgramFiles.evrerel"
+        Dim cZipName As String = cDestFolder & Path.DirectorySeparatorChar & "_ProgramFiles.evrerel"
         Dim cZipName_Temp As String
         Dim nResult As Integer
 
@@ -33,7 +33,7 @@ Module modMain
             If File.Exists(cZipName) = True Then
                 Try
                     Directory.CreateDirectory(cZipFolder)
-                    cZipName_Temp = cDestFolder & "\_ProgramFiles2.evrerel"
+                    cZipName_Temp = cDestFolder & Path.DirectorySeparatorChar & "_ProgramFiles2.evrerel"
                     ' Unpacking works on a copy so the bundled archive itself stays in place. The
                     ' copy is removed only when unpacking succeeds.
                     File.Copy(cZipName, cZipName_Temp, True)
@@ -71,7 +71,7 @@ Module modMain
         Dim sa放在前面的Update_dir_old As String
 
         cUpdatePath = modGlobal.conUpdateFolder
-        Dim cUpdateOk As String = cUpdatePath & "\" & modGlobal.conDownOkFile
+        Dim cUpdateOk As String = cUpdatePath & Path.DirectorySeparatorChar & modGlobal.conDownOkFile
         sa放在前面的Update_dir_old = "EvrerelUpdate_old"
 
         Try
@@ -87,7 +87,7 @@ Module modMain
                 If filePaths Is Nothing OrElse filePaths.Length <= 0 Then Exit Try
                 nResult = 1
 
-                Dim cUpdatePath_type As String = cUpdatePath & "\"
+                Dim cUpdatePath_type As String = cUpdatePath & Path.DirectorySeparatorChar
                 Dim nF As Integer
                 Dim cFolderName, cFileName As String
 
@@ -103,7 +103,7 @@ Module modMain
                             Continue For
                         End If
 
-                        cFolderName = Global.System.IO.Path.GetDirectoryName(sa放在前面的Update_dir_old & "\" & cFileName)
+                        cFolderName = Global.System.IO.Path.GetDirectoryName(sa放在前面的Update_dir_old & Path.DirectorySeparatorChar & cFileName)
                         If cFolderName <> "" Then
                             If Directory.Exists(cFolderName) = False Then
                                 Directory.CreateDirectory(cFolderName)
@@ -113,7 +113,7 @@ Module modMain
                         ' The old file is backed up before it is replaced, so a later failure can
                         ' restore it.
                         If File.Exists(cFileName) Then
-                            File.Copy(cFileName, sa放在前面的Update_dir_old & "\" & cFileName, True)
+                            File.Copy(cFileName, sa放在前面的Update_dir_old & Path.DirectorySeparatorChar & cFileName, True)
                             File.Delete(cFileName)
                         End If
 
@@ -139,7 +139,7 @@ Module modMain
         ElseIf nResult = 1 Then
 
             cResult = ""
-            Dim cUpdateMess As String = cUpdatePath & "\UpdateMess.txt"
+            Dim cUpdateMess As String = cUpdatePath & Path.DirectorySeparatorChar & "UpdateMess.txt"
             If File.Exists(cUpdateMess) Then
                 cResult = "本软件已完成升级操作。" & vbCrLf & _
                     File.ReadAllText(cUpdateMess, System.Text.Encoding.Default).TrimEnd()
@@ -167,7 +167,7 @@ Module modMain
 
         Dim filePaths() As String = Directory.GetFiles(cUpdatePath_old, "*.*", SearchOption.AllDirectories)
         If filePaths IsNot Nothing AndAlso filePaths.Length > 0 Then
-            Dim cUpdatePath_type As String = cUpdatePath_old & "\"
+            Dim cUpdatePath_type As String = cUpdatePath_old & Path.DirectorySeparatorChar
             Dim nF As Integer
             Dim cFileName As String
 
