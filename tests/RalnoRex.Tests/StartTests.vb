@@ -1,5 +1,3 @@
-Imports System.IO.Compression
-
 ''' <summary>
 ''' The first-start unpack and the start of the main program, through modMain.Main.
 ''' </summary>
