@@ -77,10 +77,13 @@ Public Class cjEditBox
         zo_CMStrip.Items(7).Enabled = Me.CanSelect
     End Sub
     ''' <summary>
-    ''' Only records which item was highlighted. The action waits until the menu has fully closed.
+    ''' Only records which item was clicked. The action waits until the menu has fully closed.
     ''' </summary>
     Private Sub zo_CMStrip_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosingEventArgs) Handles zo_CMStrip.Closing
         Dim ooSelItem As Object = Nothing
+
+        ' A menu dismissed by Escape or a click elsewhere runs nothing, even with an item highlighted.
+        If e.CloseReason <> ToolStripDropDownCloseReason.ItemClicked Then Exit Sub
 
         For Each ooSelItem In zo_CMStrip.Items
             If ooSelItem.Selected Then
@@ -106,7 +109,7 @@ Public Class cjEditBox
             Case 4   '粘贴        Ctrl+V
                 Me.Paste()
             Case 5   '清除        Delete
-                Me.Cut()
+                Me.SelectedText = ""
             Case 7   '全部选定    Ctrl+A
                 Me.SelectAll()
         End Select

@@ -27,18 +27,18 @@ Module modMain
         Dim cZipName_Temp As String
         Dim nResult As Integer
 
-        ' The model_sdf folder marks a finished first run. It is created before unpacking, so
-        ' after a failed unpack later runs skip unpacking.
+        ' The model_sdf folder marks a finished first run. It is created once unpacking succeeds, so
+        ' after a failed unpack the next start unpacks again.
         If Directory.Exists(cZipFolder) = False Then
             If File.Exists(cZipName) = True Then
                 Try
-                    Directory.CreateDirectory(cZipFolder)
                     cZipName_Temp = cDestFolder & Path.DirectorySeparatorChar & "_ProgramFiles2.evrerel"
                     ' Unpacking works on a copy so the bundled archive itself stays in place. The
                     ' copy is removed only when unpacking succeeds.
                     File.Copy(cZipName, cZipName_Temp, True)
                     nResult = modPkzip.DeCompress(cZipName_Temp, cDestFolder, 0)
                     If nResult >= 0 Then
+                        Directory.CreateDirectory(cZipFolder)
                         File.Delete(cZipName_Temp)
                     Else
                         Return "软件初始化过程有误，需删除本软件后，重新安装！。"
@@ -160,10 +160,12 @@ Module modMain
 
     ''' <summary>
     ''' Copies backed-up files over the current ones. Files that the update added without replacing
-    ''' anything are left in place.
+    ''' anything are left in place. A file that cannot be replaced, such as one locked by a running
+    ''' instance, is skipped, and the backup folder is then kept.
     ''' </summary>
     Private Sub z_Restore(ByVal cUpdatePath_old As String)
         If IO.Directory.Exists(cUpdatePath_old) = False Then Exit Sub
+        Dim nFailed As Integer = 0
 
         Dim filePaths() As String = Directory.GetFiles(cUpdatePath_old, "*.*", SearchOption.AllDirectories)
         If filePaths IsNot Nothing AndAlso filePaths.Length > 0 Then
@@ -175,12 +177,16 @@ Module modMain
                 nF = subFolder.IndexOf(cUpdatePath_type)
                 If nF >= 0 Then
                     cFileName = subFolder.Substring(nF + cUpdatePath_type.Length)
-                    File.Copy(subFolder, cFileName, True)
+                    Try
+                        File.Copy(subFolder, cFileName, True)
+                    Catch ex As Exception
+                        nFailed += 1
+                    End Try
                 End If
             Next
         End If
 
-        Directory.Delete(cUpdatePath_old, True)
+        If nFailed = 0 Then Directory.Delete(cUpdatePath_old, True)
     End Sub
 
     Private Function z_GetMainName() As String

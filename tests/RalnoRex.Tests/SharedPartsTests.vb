@@ -90,16 +90,16 @@ Public Class SharedPartsTests
     End Sub
 
     ''' <summary>
-    ''' Opens the box's menu, picks item nIndex (none when -1) and closes it as a click does.
-    ''' Returns which items were enabled when it opened.
+    ''' Opens the box's menu, highlights item nIndex (none when -1) and closes it for nReason, by
+    ''' default as a click does. Returns which items were enabled when it opened.
     ''' </summary>
-    Private Shared Function z_Pick(ByVal oBox As RalnoRex.cjEditBox, ByVal nIndex As Integer) As String
+    Private Shared Function z_Pick(ByVal oBox As RalnoRex.cjEditBox, ByVal nIndex As Integer, Optional ByVal nReason As ToolStripDropDownCloseReason = ToolStripDropDownCloseReason.ItemClicked) As String
         Dim cEnabled As String
 
         oBox.zo_CMStrip.Show(oBox, New Drawing.Point(5, 5))
         cEnabled = String.Concat(oBox.zo_CMStrip.Items.Cast(Of ToolStripItem).Select(Function(o) If(o.Enabled, "1", "0")))
         If nIndex >= 0 Then oBox.zo_CMStrip.Items(nIndex).Select()
-        oBox.zo_CMStrip.Close(ToolStripDropDownCloseReason.ItemClicked)
+        oBox.zo_CMStrip.Close(nReason)
         Application.DoEvents()
         Return cEnabled
     End Function
@@ -124,6 +124,11 @@ Public Class SharedPartsTests
 
             oBox.Select(0, 4)
             Assert.Equal("1111", z_Pick(oBox, 5).Substring(2, 4))
+            Assert.Equal("def", oBox.Text)
+            Assert.Equal("abc def", Clipboard.GetText())
+
+            oBox.Select(0, 1)
+            z_Pick(oBox, 5, ToolStripDropDownCloseReason.Keyboard)
             Assert.Equal("def", oBox.Text)
         End Using
     End Sub

@@ -32,7 +32,6 @@ Public Class StartTests
 
         Assert.Equal("软件初始化过程有误，需删除本软件后，重新安装！。", z_CallMain("z_Decomp"))
 
-        Directory.Delete("model_sdf")
         Assert.Equal({"modMain.Main"}, z_CloseForms(Sub() z_CallMain("Main")))
         Assert.Empty(z_MainLog(1, 3))
     End Sub

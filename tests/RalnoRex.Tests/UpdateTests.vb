@@ -56,6 +56,14 @@ Public Class UpdateTests
         Assert.False(Directory.Exists("EvrerelUpdate_old"))
         Assert.True(File.Exists(zc_New))
         Assert.Single(z_MainLog(1))
+
+        ' A file the restore cannot replace, here one under the file "sub", does not stop the rest,
+        ' and the backup is kept.
+        z_Write(Path.Combine("EvrerelUpdate_old", "data.txt"), "older")
+        z_Write(zc_Old, "old")
+        z_CallMain("z_Restore", "EvrerelUpdate_old")
+        Assert.Equal("older", File.ReadAllText("data.txt"))
+        Assert.True(File.Exists(zc_Old))
     End Sub
 
 End Class
