@@ -80,14 +80,14 @@ Public Class cjEditBox
     ''' Only records which item was clicked. The action waits until the menu has fully closed.
     ''' </summary>
     Private Sub zo_CMStrip_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosingEventArgs) Handles zo_CMStrip.Closing
-        Dim ooSelItem As Object = Nothing
+        Dim oSelItem As Object = Nothing
 
         ' A menu dismissed by Escape or a click elsewhere runs nothing, even with an item highlighted.
         If e.CloseReason <> ToolStripDropDownCloseReason.ItemClicked Then Exit Sub
 
-        For Each ooSelItem In zo_CMStrip.Items
-            If ooSelItem.Selected Then
-                zn_SelIndex = zo_CMStrip.Items.IndexOf(ooSelItem)
+        For Each oSelItem In zo_CMStrip.Items
+            If oSelItem.Selected Then
+                zn_SelIndex = zo_CMStrip.Items.IndexOf(oSelItem)
             End If
         Next
     End Sub
@@ -95,7 +95,7 @@ Public Class cjEditBox
         ' The menu closed without an item being picked.
         If zn_SelIndex < 0 Then Exit Sub
 
-        Dim ooSelItem As Object = Nothing
+        Dim oSelItem As Object = Nothing
 
         Select Case zn_SelIndex
             Case 0   '撤消        Ctrl+Z

@@ -68,42 +68,42 @@ Module modMain
         Dim cUpdatePath As String
         Dim nResult As Integer = 0
         Dim cResult As String
-        Dim sa放在前面的Update_dir_old As String
+        Dim cUpdatePath_old As String
 
         cUpdatePath = modGlobal.conUpdateFolder
         Dim cUpdateOk As String = cUpdatePath & Path.DirectorySeparatorChar & modGlobal.conDownOkFile
-        sa放在前面的Update_dir_old = "EvrerelUpdate_old"
+        cUpdatePath_old = "EvrerelUpdate_old"
 
         Try
             ' The marker file is downloaded last, so its presence means the download finished.
             If File.Exists(cUpdateOk) Then
-                If Directory.Exists(sa放在前面的Update_dir_old) Then
+                If Directory.Exists(cUpdatePath_old) Then
                     ' Only the latest backup is kept.
-                    Directory.Delete(sa放在前面的Update_dir_old, True)              '临时， 4/27/2016
+                    Directory.Delete(cUpdatePath_old, True)              '临时， 4/27/2016
                 End If
-                Directory.CreateDirectory(sa放在前面的Update_dir_old)
+                Directory.CreateDirectory(cUpdatePath_old)
 
                 Dim filePaths() As String = Directory.GetFiles(cUpdatePath, "*.*", SearchOption.AllDirectories)
                 If filePaths Is Nothing OrElse filePaths.Length <= 0 Then Exit Try
                 nResult = 1
 
-                Dim cUpdatePath_type As String = cUpdatePath & Path.DirectorySeparatorChar
+                Dim cPathPrefix As String = cUpdatePath & Path.DirectorySeparatorChar
                 Dim nF As Integer
                 Dim cFolderName, cFileName As String
 
-                For Each subFolder As String In filePaths
-                    nF = subFolder.IndexOf(cUpdatePath_type)
+                For Each cFilePath As String In filePaths
+                    nF = cFilePath.IndexOf(cPathPrefix)
                     If nF >= 0 Then
                         ' Example: "EvrerelUpdate_new\sub\a.dll" gives "sub\a.dll", installed
                         ' under the current directory and backed up to
                         ' "EvrerelUpdate_old\sub\a.dll".
-                        cFileName = subFolder.Substring(nF + cUpdatePath_type.Length)
+                        cFileName = cFilePath.Substring(nF + cPathPrefix.Length)
                         ' This literal must stay equal to modGlobal.conDownOkFile.
                         If cFileName = "DownOk_all.cj" Then
                             Continue For
                         End If
 
-                        cFolderName = Global.System.IO.Path.GetDirectoryName(sa放在前面的Update_dir_old & Path.DirectorySeparatorChar & cFileName)
+                        cFolderName = Global.System.IO.Path.GetDirectoryName(cUpdatePath_old & Path.DirectorySeparatorChar & cFileName)
                         If cFolderName <> "" Then
                             If Directory.Exists(cFolderName) = False Then
                                 Directory.CreateDirectory(cFolderName)
@@ -113,7 +113,7 @@ Module modMain
                         ' The old file is backed up before it is replaced, so a later failure can
                         ' restore it.
                         If File.Exists(cFileName) Then
-                            File.Copy(cFileName, sa放在前面的Update_dir_old & Path.DirectorySeparatorChar & cFileName, True)
+                            File.Copy(cFileName, cUpdatePath_old & Path.DirectorySeparatorChar & cFileName, True)
                             File.Delete(cFileName)
                         End If
 
@@ -123,7 +123,7 @@ Module modMain
                                 Directory.CreateDirectory(cFolderName)
                             End If
                         End If
-                        File.Copy(subFolder, cFileName, True)
+                        File.Copy(cFilePath, cFileName, True)
                     End If
                 Next
             End If
@@ -135,7 +135,7 @@ Module modMain
 
         If nResult = -1 Then
             MessageBox.Show("升级操作有误，升级操作被取消！，可能因为运行了本软件的多个进程。" & vbCrLf & "将继续运行未升级前的版本。" & vbCrLf & vbCrLf & "注：下次启动本软件时，会重新执行升级操作。", "升级提示", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
-            z_Restore(sa放在前面的Update_dir_old)
+            z_Restore(cUpdatePath_old)
         ElseIf nResult = 1 Then
 
             cResult = ""
@@ -169,16 +169,16 @@ Module modMain
 
         Dim filePaths() As String = Directory.GetFiles(cUpdatePath_old, "*.*", SearchOption.AllDirectories)
         If filePaths IsNot Nothing AndAlso filePaths.Length > 0 Then
-            Dim cUpdatePath_type As String = cUpdatePath_old & Path.DirectorySeparatorChar
+            Dim cPathPrefix As String = cUpdatePath_old & Path.DirectorySeparatorChar
             Dim nF As Integer
             Dim cFileName As String
 
-            For Each subFolder As String In filePaths
-                nF = subFolder.IndexOf(cUpdatePath_type)
+            For Each cFilePath As String In filePaths
+                nF = cFilePath.IndexOf(cPathPrefix)
                 If nF >= 0 Then
-                    cFileName = subFolder.Substring(nF + cUpdatePath_type.Length)
+                    cFileName = cFilePath.Substring(nF + cPathPrefix.Length)
                     Try
-                        File.Copy(subFolder, cFileName, True)
+                        File.Copy(cFilePath, cFileName, True)
                     Catch ex As Exception
                         nFailed += 1
                     End Try
