@@ -95,8 +95,6 @@ Public Class cjEditBox
         ' The menu closed without an item being picked.
         If zn_SelIndex < 0 Then Exit Sub
 
-        Dim oSelItem As Object = Nothing
-
         Select Case zn_SelIndex
             Case 0   '撤消        Ctrl+Z
                 Me.Undo()

@@ -60,7 +60,7 @@ Module modMain
         cMainName = z_GetMainName()  '获取主程序名
         If cMainName Is Nothing OrElse cMainName = "" Then Exit Sub
 
-        Dim proc As Process = Process.Start(cMainName)
+        Process.Start(cMainName)
     End Sub
 
     '升级功能
@@ -98,12 +98,11 @@ Module modMain
                         ' under the current directory and backed up to
                         ' "EvrerelUpdate_old\sub\a.dll".
                         cFileName = cFilePath.Substring(nF + cPathPrefix.Length)
-                        ' This literal must stay equal to modGlobal.conDownOkFile.
-                        If cFileName = "DownOk_all.cj" Then
+                        If cFileName = modGlobal.conDownOkFile Then
                             Continue For
                         End If
 
-                        cFolderName = Global.System.IO.Path.GetDirectoryName(cUpdatePath_old & Path.DirectorySeparatorChar & cFileName)
+                        cFolderName = Path.GetDirectoryName(cUpdatePath_old & Path.DirectorySeparatorChar & cFileName)
                         If cFolderName <> "" Then
                             If Directory.Exists(cFolderName) = False Then
                                 Directory.CreateDirectory(cFolderName)
@@ -117,7 +116,7 @@ Module modMain
                             File.Delete(cFileName)
                         End If
 
-                        cFolderName = Global.System.IO.Path.GetDirectoryName(cFileName)
+                        cFolderName = Path.GetDirectoryName(cFileName)
                         If cFolderName <> "" Then
                             If Directory.Exists(cFolderName) = False Then
                                 Directory.CreateDirectory(cFolderName)
@@ -192,8 +191,6 @@ Module modMain
     Private Function z_GetMainName() As String
         Const cIniName As String = "RalnoRex.ini"
         Dim cMainName As String
-        ' Default is the system ANSI code page.
-        Dim encoder As System.Text.Encoding = System.Text.Encoding.Default
 
         cMainName = Nothing
         If IO.File.Exists(cIniName) = False Then
@@ -202,7 +199,8 @@ Module modMain
         End If
 
         Try
-            Dim readfile As StreamReader = New StreamReader(cIniName, encoder)
+            ' Default is the system ANSI code page.
+            Dim readfile As StreamReader = New StreamReader(cIniName, System.Text.Encoding.Default)
             cMainName = readfile.ReadToEnd
             readfile.Close()
         Catch ex As Exception
