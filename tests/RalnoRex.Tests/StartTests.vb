@@ -8,7 +8,7 @@ Public Class StartTests
     Public Sub FirstStartUnpacksAndStartsMain_SecondStartOnlyStarts()
         Dim cStage As String = zc_Folder & "_stage"
         z_AddMainProgram(Directory.CreateDirectory(cStage).FullName)
-        File.WriteAllText(Path.Combine(Directory.CreateDirectory(Path.Combine(cStage, "sub")).FullName, "data.txt"), "data")
+        z_Write(Path.Combine(cStage, "sub", "data.txt"), "data")
         ZipFile.CreateFromDirectory(cStage, "_ProgramFiles.evrerel")
         Directory.Delete(cStage, True)
 
